@@ -89,13 +89,13 @@ Public Class SwiftClipboard
     End Sub
 
     Private Sub saveIMG()
-        SFileName = txtPath.Text & "\" & txtPrefix.Text & txtSerial.Text & ".jpg"
+        SFileName = txtPath.Text & System.IO.Path.DirectorySeparatorChar & txtPrefix.Text & txtSerial.Text & ".jpg"
         ' Existing files are skipped by counting up. Each Text change reruns
         ' txtSerial_TextChanged, which resets SDigitsF to the new length, so with "00" the serial
         ' after 99 is "100".
         Do While Boo_FileExist(SFileName) = True
             txtSerial.Text = Format(CDbl(txtSerial.Text) + 1, SDigitsF)
-            SFileName = txtPath.Text & "\" & txtPrefix.Text & txtSerial.Text & ".jpg"
+            SFileName = txtPath.Text & System.IO.Path.DirectorySeparatorChar & txtPrefix.Text & txtSerial.Text & ".jpg"
         Loop
         clipboardImage.Save(SFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
         RTextV(SFileName & "已保存!", 2)
