@@ -40,6 +40,7 @@ Public Class SwiftClipboard
                 SendMessage(mNextClipBoardViewerHWnd, m.Msg, m.WParam, m.LParam)
                 ''内容变化了
                 If Clipboard.ContainsImage Then
+                    If clipboardImage IsNot Nothing Then clipboardImage.Dispose()
                     clipboardImage = Clipboard.GetImage
                     PictureBox1.Image = clipboardImage
                     IsNewIMG = True
@@ -67,6 +68,11 @@ Public Class SwiftClipboard
         End Select
         '调用默认的窗体 WinProc
         Call MyBase.WndProc(m)
+    End Sub
+
+    Private Sub SwiftClipboard_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' Leaves the viewer chain, joining the viewer before this window to the next one.
+        ChangeClipboardChain(Me.Handle, mNextClipBoardViewerHWnd)
     End Sub
 
     Private Sub SwiftClipboard_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -97,7 +103,12 @@ Public Class SwiftClipboard
             txtSerial.Text = Format(CDbl(txtSerial.Text) + 1, SDigitsF)
             SFileName = txtPath.Text & System.IO.Path.DirectorySeparatorChar & txtPrefix.Text & txtSerial.Text & ".jpg"
         Loop
-        clipboardImage.Save(SFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        Try
+            clipboardImage.Save(SFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        Catch ex As Exception
+            RTextV(SFileName & " " & ex.Message, 1)
+            Exit Sub
+        End Try
         RTextV(SFileName & "已保存!", 2)
         ' Moves past the saved number so the next save starts there.
         txtSerial.Text = Format(CDbl(txtSerial.Text) + 1, SDigitsF)

@@ -81,6 +81,12 @@ Public Class SwiftClipboardTests
     <Fact>
     Public Sub CopiedImageShowsAndCopiedTextLeavesIt()
         ShowForm()
+        ' A window that registers after this one hands the chain back when it closes.
+        Using later As New Global.SwiftClipboard.SwiftClipboard()
+            later.Show()
+            PumpUntil(Function() False, 0.5)
+            later.Close()
+        End Using
         CopyImage(40, 30)
         PumpUntil(Function() form.PictureBox1.Image IsNot Nothing)
         Dim shown As Image = form.PictureBox1.Image
