@@ -114,7 +114,7 @@ Public Class SwiftClipboard
         txtSerial.Text = Format(CDbl(txtSerial.Text) + 1, SDigitsF)
     End Sub
 
-    Private Sub txtSerail_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtSerial.KeyPress
+    Private Sub txtSerial_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtSerial.KeyPress
         ' 8 is Backspace.
         If Char.IsDigit(e.KeyChar) Or Asc(e.KeyChar) = 8 Then
             e.Handled = False
