@@ -26,10 +26,8 @@ Module Module1
     ''' </summary>
     Function DigitFormat(ByVal txt As String) As String
         'Function: Convert a textbox string to digits e.g."0001"
-        Dim k As Integer
         Dim sDigitFormat As String = ""
-        k = Len(txt)   'k chars
-        For i = 0 To k - 1
+        For i = 0 To Len(txt) - 1
             sDigitFormat = sDigitFormat & "0"
         Next
         Return sDigitFormat

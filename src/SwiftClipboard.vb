@@ -126,9 +126,7 @@ Public Class SwiftClipboard
     Private Sub txtPrefix_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPrefix.KeyPress
         ' The doubled quote is one quote character.
         Dim strIllegal As String = "\/:*?""<>|"
-        Dim Aa As Char
-        Aa = e.KeyChar
-        If InStr(strIllegal, Aa) Then
+        If InStr(strIllegal, e.KeyChar) Then
             e.Handled = True
         Else
             e.Handled = False
