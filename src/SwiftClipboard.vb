@@ -115,8 +115,7 @@ Public Class SwiftClipboard
     End Sub
 
     Private Sub txtSerial_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtSerial.KeyPress
-        ' 8 is Backspace.
-        If Char.IsDigit(e.KeyChar) Or Asc(e.KeyChar) = 8 Then
+        If Char.IsDigit(e.KeyChar) Or e.KeyChar = ControlChars.Back Then
             e.Handled = False
         Else
             e.Handled = True
